@@ -43,4 +43,14 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module MySettingsProperty
+        
+        Friend ReadOnly Property Settings() As Global.CorrectionProg.My.MySettings
+            Get
+                Return Global.CorrectionProg.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
