@@ -5,8 +5,8 @@
 # Run it again to start afresh with the sample rows.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-data=${ERPDB_DATA:-/tmp/correctionprog-erpdb}
-port=${ERPDB_PORT:-3407}
+data=/tmp/correctionprog-erpdb
+port=3407
 root=(mariadb -uroot --socket="$data/mysqld.sock")
 
 if ! "${root[@]}" -e "SELECT 1" >/dev/null 2>&1; then

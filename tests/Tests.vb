@@ -3,6 +3,7 @@
 ' tests are a program of their own with the sample lib folder copied beside it.
 Module Tests
     Private passed, failed As Integer
+    Private Const StandIn As String = "DSN=erpdb;UID=erp;PWD=erp-pass;"
 
     <STAThread>
     Sub Main(args As String())
@@ -86,7 +87,7 @@ Module Tests
     End Function
 
     Private Function Query(sql As String) As DataTable
-        Using connection As New OdbcConnection("DSN=erpdb;UID=erp;PWD=erp-pass;")
+        Using connection As New OdbcConnection(StandIn)
             Dim table As New DataTable
             Call New OdbcDataAdapter(sql, connection).Fill(table)
             Return table
@@ -94,7 +95,7 @@ Module Tests
     End Function
 
     Private Sub Execute(sql As String)
-        Using connection As New OdbcConnection("DSN=erpdb;UID=erp;PWD=erp-pass;")
+        Using connection As New OdbcConnection(StandIn)
             connection.Open()
             Call New OdbcCommand(sql, connection).ExecuteNonQuery()
         End Using
