@@ -122,7 +122,7 @@ Public Class Correction
                 Dim reader As OdbcDataReader = command.ExecuteReader
                 ' Only the first row is read. Any column where the copies differ takes the first
                 ' row's value.
-                If reader.HasRows Then
+                If reader.Read() Then
 
                     insertQ = "INSERT INTO tssoc206 " & _
                         "(orno,asln,acln,emno,dltm,actm,rjtm,pstm,pftm,astm,aftm,jctm,ltct,upd_flag,atyn) " & _
