@@ -234,7 +234,7 @@ Public Class Correction
             Next
 
         Catch ex As Exception
-            MessageBox.Show("Critical error...correction failed: " & ex.Message & " at executing:" & currentQ)
+            Throw New Exception("Critical error...correction failed: " & ex.Message & " at executing:" & currentQ, ex)
 
         End Try
 
