@@ -167,6 +167,7 @@ Public Class Correction
     Private Function ConnectToDatabase() As Boolean
         Dim connected As Boolean = True
         Try
+            If connection IsNot Nothing Then connection.Close()
             connection = New OdbcConnection
             ' Only DSN, user and password reach the connection. The server and database boxes are
             ' only shown to the user.
