@@ -119,7 +119,7 @@ Public Class Correction
                     "asln =" & asln & ""
                 Dim command As OdbcCommand = connection.CreateCommand
                 command.CommandText = oneOfDuplicateRecord
-                Dim reader As OdbcDataReader = command.ExecuteReader
+                Using reader As OdbcDataReader = command.ExecuteReader
                 ' Only the first row is read. Any column where the copies differ takes the first
                 ' row's value.
                 If reader.Read() Then
@@ -142,7 +142,7 @@ Public Class Correction
                     queries.Add("BEGIN" & Environment.NewLine & deleteQ & Environment.NewLine & insertQ & Environment.NewLine & "END")
 
                 End If
-                reader.Close()
+                End Using
 
             Next
             executeSqlQueries(queries)
