@@ -161,7 +161,7 @@ Public Class Correction
         Else
             ' The value is written as a quoted 'yyyy-MM-dd HH:mm:ss' literal, so fractions of a
             ' second are dropped.
-            Return "'" & CDate(item).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+            Return "'" & CDate(item).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "'"
         End If
     End Function
     Private Function ConnectToDatabase() As Boolean

@@ -167,7 +167,12 @@ Module Tests
         ResetTable()
         Using form = Loaded("erp-pass")
             Click(form, "btnCheck")
-            Check(Click(form, "btnCorrect") = "Correction competed successfully", "no success message")
+            ' The dates written back must not follow the calendar of the user's culture.
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("th-TH")
+            Dim said = Click(form, "btnCorrect")
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            Check(said = "Correction competed successfully", "no success message")
             Check(Find(Of DataGridView)(form, "gridResult").DataSource Is Nothing, "grid not cleared")
             Dim rows = Query("SELECT CONCAT_WS(' ', orno, emno, IFNULL(dltm, '-'), IFNULL(actm, '-'), IFNULL(rjtm, '-'), IFNULL(ltct, '-'), upd_flag, atyn + 0) FROM tssoc206 ORDER BY orno").Rows
             Dim table = String.Join(Environment.NewLine, rows.Cast(Of DataRow).Select(Function(row) row(0).ToString()))
