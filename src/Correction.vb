@@ -44,16 +44,12 @@ Public Class Correction
                 Select Case key
                     Case "dsn"
                         txtDSN.Text = line.Split("=")(1)
-                        Exit Select
                     Case "dbmachinename"
                         txtServer.Text = line.Split("=")(1)
-                        Exit Select
                     Case "database"
                         txtDB.Text = line.Split("=")(1)
-                        Exit Select
                     Case "user"
                         txtUser.Text = line.Split("=")(1)
-                        Exit Select
                 End Select
             Next
             ' The password and the old results are cleared when new settings are loaded.
