@@ -206,9 +206,9 @@ Public Class Correction
 
             ' This returns one row per repeated key, whatever the count. A key stored three times
             ' appears once.
-            Dim numberOfDuplicatesquery As String = "select orno, acln, asln from tssoc206 group by orno, acln, asln having count(*) > 1"
+            Dim duplicateKeysQuery As String = "select orno, acln, asln from tssoc206 group by orno, acln, asln having count(*) > 1"
             Dim command As OdbcCommand = connection.CreateCommand
-            command.CommandText = numberOfDuplicatesquery
+            command.CommandText = duplicateKeysQuery
             Dim dataAdapter As OdbcDataAdapter = New OdbcDataAdapter(command)
             returnedSet = New DataSet
             dataAdapter.Fill(returnedSet)
