@@ -112,7 +112,7 @@ Public Class Correction
                 Dim oneOfDuplicateRecord As String = "SELECT * FROM TSSOC206 " & _
                     "WHERE orno = '" & orno & "' and " & _
                     "acln =" & acln & " and " & _
-                    "asln =" & asln & ""
+                    "asln =" & asln
                 Dim command As OdbcCommand = connection.CreateCommand
                 command.CommandText = oneOfDuplicateRecord
                 Using reader As OdbcDataReader = command.ExecuteReader
